@@ -26,12 +26,19 @@ Public NotInheritable Class AboutBox
     End Sub
 
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
-        ' Disposing destroys the form, so a disposed instance cannot be shown again.
-        Me.Dispose()
+        ' Closing ends the dialog and keeps the form, so the same instance is shown again next time.
+        ' (Disposing it inside its own modal loop leaves Mono's loop waiting and the main window disabled.)
+        Me.Close()
     End Sub
 
     Private Sub DonatePicBox_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles DonatePicBox.Click
-        Process.Start("https://www.paypal.com/cgi-bin/webscr?cmd=_xclick&business=donations@mail.example&item_name=Donating%20to%20ColorMixer%202&currency_code=USD")
+        Dim DonationPage As String = "https://www.paypal.com/cgi-bin/webscr?cmd=_xclick&business=donations@mail.example&item_name=Donating%20to%20ColorMixer%202&currency_code=USD"
+        Try
+            Process.Start(DonationPage)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Mono 6.6 and later on Linux no longer hand a web address on to xdg-open (mono/mono#19836).
+            Process.Start("xdg-open", DonationPage)
+        End Try
     End Sub
 
     Private Sub DonatePicBox_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DonatePicBox.MouseEnter
