@@ -6,6 +6,12 @@
 #include <stdint.h>
 #include <string.h>
 #include <dlfcn.h>
+#include <X11/Xlib.h>
+#include <X11/Xutil.h>
+#include <cairo/cairo.h>
+
+/* The start of libgdiplus's GpGraphics: its cairo context and, for a window, the X11 window. */
+typedef struct { int backend; cairo_t *ct; void *copy_of_ctm; cairo_matrix_t previous_matrix; Display *display; Drawable drawable; } Graphics;
 
 typedef void GpBitmap;
 typedef struct { int X, Y, Width, Height; } GpRect;
@@ -144,12 +150,47 @@ int GetPixel(void *hdc, int x, int y)
     return (argb >> 16 & 0xFF) | (argb & 0xFF00) | (argb & 0xFF) << 16;
 }
 
+/* A window's DC reads what is on screen in the window's area, as Windows does: overlapping
+ * controls included. Under X11 each control is a window of its own, so the pixels come from the
+ * root window, which holds them all. */
+static int copy_screen(Graphics *dest, int x, int y, int width, int height, Graphics *src, int xsrc, int ysrc)
+{
+    Window root = DefaultRootWindow(src->display), child;
+    XWindowAttributes screen;
+    cairo_surface_t *pixels;
+    XImage *image;
+    int rx, ry, copied;
+
+    XTranslateCoordinates(src->display, src->drawable, root, xsrc, ysrc, &rx, &ry, &child);
+    XGetWindowAttributes(src->display, root, &screen);
+    if (rx < 0) { x -= rx; width += rx; rx = 0; }
+    if (ry < 0) { y -= ry; height += ry; ry = 0; }
+    if (width > screen.width - rx) width = screen.width - rx;
+    if (height > screen.height - ry) height = screen.height - ry;
+    if (width <= 0 || height <= 0) return 1;
+    if (!(image = XGetImage(src->display, root, rx, ry, width, height, AllPlanes, ZPixmap))) return 0;
+    if ((copied = image->bits_per_pixel == 32)) {
+        pixels = cairo_image_surface_create_for_data((unsigned char *)image->data, CAIRO_FORMAT_RGB24, width, height, image->bytes_per_line);
+        cairo_save(dest->ct);
+        cairo_set_operator(dest->ct, CAIRO_OPERATOR_SOURCE);
+        cairo_set_source_surface(dest->ct, pixels, x, y);
+        cairo_rectangle(dest->ct, x, y, width, height);
+        cairo_fill(dest->ct);
+        cairo_restore(dest->ct);
+        cairo_surface_destroy(pixels);
+    }
+    XDestroyImage(image);
+    return copied;
+}
+
 int BitBlt(void *hdest, int x, int y, int width, int height, void *hsrc, int xsrc, int ysrc, int rop)
 {
     GpBitmap *dest = bitmap_of(hdest), *src = bitmap_of(hsrc);
     GpRect d, s;
     BitmapData in, out;
 
+    if (!find(hdest, 1) && !find(hsrc, 1) && ((Graphics *)hsrc)->drawable)
+        return copy_screen(hdest, x, y, width, height, hsrc, xsrc, ysrc);
     if (!find(hdest, 1) || !find(hsrc, 1)) {
         /* Not two memory DCs of this library: libgdiplus copies between its own HDCs. */
         static int (*gdiplus_bitblt)(void *, int, int, int, int, void *, int, int, int);
