@@ -436,10 +436,11 @@ Public Class ColorMixer2
 
     ''' <summary>
     ''' Picks the gauge picture by amount: up to 0.35, from 0.7, or in between. The label shows a
-    ''' rounded percentage, so 0.2 shows "20%".
+    ''' rounded percentage, so 0.2 shows "20%". The amount is rounded the same way before it is
+    ''' compared, because repeated steps of 0.05 drift off the exact values.
     ''' </summary>
     Private Sub RefreshGraph()
-        Select Case InkQty
+        Select Case CSng(Math.Round(InkQty, 2))
             Case Is <= 0.35F
                 Graph_2.Image = My.Resources.InkQty_3
             Case Is >= 0.7F

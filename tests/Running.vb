@@ -104,7 +104,7 @@ Friend NotInheritable Class Running
     End Function
 
     Public Shared Function Method(ByVal name As String) As MethodInfo
-        Return GetType(ColorMixer2.ColorMixer2).GetMethod(name, Flags)
+        Return GetType(ColorMixer2.ColorMixer2).GetMethod(name, Flags Or BindingFlags.IgnoreCase)
     End Function
 
     ''' <summary>A private field of the form; a WithEvents field is read through its property.</summary>
