@@ -77,7 +77,16 @@ Friend NotInheritable Class Running
     ''' </summary>
     Public Sub WaitForPicture()
         WaitFor(Function() Run(Function() Form.Canvas.Image IsNot Nothing AndAlso Form.Canvas.Image.Width = 800))
-        Run(Sub() Form.Refresh())
+        ' The program copies the screen (undo, redo, strokes, help, print): wait until the window
+        ' is on screen and shows the picture.
+        WaitFor(Function() Run(Function()
+                                   Form.Refresh()
+                                   Using shot As New Bitmap(800, 600), screen = Graphics.FromImage(shot)
+                                       screen.CopyFromScreen(Form.Canvas.PointToScreen(Point.Empty), Point.Empty, shot.Size)
+                                       Dim picture = CType(Form.Canvas.Image, Bitmap)
+                                       Return Enumerable.Range(0, 100).All(Function(i) shot.GetPixel(i * 8, i * 6) = picture.GetPixel(i * 8, i * 6))
+                                   End Using
+                               End Function))
     End Sub
 
     ''' <summary>True once the program's thread has ended, that is once the program has closed.</summary>
@@ -94,9 +103,15 @@ Friend NotInheritable Class Running
         Form.Invoke(code)
     End Sub
 
-    ''' <summary>Calls a private handler of the form with the form as sender.</summary>
+    ''' <summary>
+    ''' Calls a private handler of the form with the form as sender, then lets the message loop run
+    ''' once, as it does between two events of the mouse (it sends what was drawn to the screen).
+    ''' </summary>
     Public Sub Handle(ByVal name As String, Optional ByVal e As EventArgs = Nothing)
-        Run(Sub() Method(name).Invoke(Form, New Object() {Form, If(e, EventArgs.Empty)}))
+        Run(Sub()
+                Method(name).Invoke(Form, New Object() {Form, If(e, EventArgs.Empty)})
+                Application.DoEvents()
+            End Sub)
     End Sub
 
     Public Shared Function Mouse(ByVal button As MouseButtons, Optional ByVal x As Integer = 0, Optional ByVal y As Integer = 0) As MouseEventArgs
