@@ -26,8 +26,8 @@ Public NotInheritable Class AboutBox
     End Sub
 
     Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
-        ' Closing ends the dialog and keeps the form, so the same instance is shown again next time.
-        ' (Disposing it inside its own modal loop leaves Mono's loop waiting and the main window disabled.)
+        ' Closing ends the dialog, and My.Forms shows the box again next time. (Disposing it inside its
+        ' own modal loop leaves Mono's loop waiting and the main window disabled.)
         Me.Close()
     End Sub
 
