@@ -45,6 +45,7 @@ Friend NotInheritable Class Running
                             invoker.SetValue(Nothing, control)
                             GetType(ColorMixer2.ColorMixer2).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}})
                         End Sub)
+        Ui.IsBackground = True
         Ui.SetApartmentState(ApartmentState.STA)
         Ui.Start()
         If waitForWindow Then
