@@ -484,7 +484,7 @@ Public Class ColorMixer2
         ' click does nothing.
         If Me.Cursor = MyCustomCursor(8) And e.Button = MouseButtons.Left And Me.CupInkStatus Then
             ' Fill Mode
-            UndoPaint = CType((copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height)).Clone), Bitmap)
+            UndoPaint = copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height))
 
             oldX = e.X
             oldY = e.Y
@@ -503,7 +503,7 @@ Public Class ColorMixer2
             Canvas.Update()
 
 
-            RedoPaint = CType((copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height)).Clone), Bitmap)
+            RedoPaint = copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height))
         End If
 
 
@@ -511,7 +511,7 @@ Public Class ColorMixer2
             ' Pen Mode 
 
             ' Reset Stack Undo-Redo
-            UndoPaint = CType((copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height)).Clone), Bitmap)
+            UndoPaint = copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height))
 
 
             Me.myUserColor = Color.Black
@@ -543,13 +543,16 @@ Public Class ColorMixer2
                 .FillEllipse(myBrush, TempX, TempY, TempSize, TempSize)
             End With
 
+            myBrush.Dispose()
+            myGraphics.Dispose()
+
         End If
 
         If Me.Cursor = MyCustomCursor(10) And e.Button = MouseButtons.Left Then
             ' Eraser Mode 
 
             ' Reset Stack Undo-Redo
-            UndoPaint = CType((copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height)).Clone), Bitmap)
+            UndoPaint = copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height))
 
 
             ' The eraser is the pen tool drawing white. myUserColor set here is also the colour
@@ -578,6 +581,9 @@ Public Class ColorMixer2
                 .FillEllipse(myBrush, TempX, TempY, TempSize, TempSize)
             End With
 
+            myBrush.Dispose()
+            myGraphics.Dispose()
+
         End If
 
 
@@ -597,7 +603,7 @@ Public Class ColorMixer2
         If Me.Cursor = MyCustomCursor(9) Or Me.Cursor = MyCustomCursor(10) Then
 
             ' Draw the Canvas
-            RedoPaint = CType((copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height)).Clone), Bitmap)
+            RedoPaint = copyRect(Canvas, New RectangleF(0, 0, Canvas.Width, Canvas.Height))
 
             Canvas.Image = RedoPaint
 
@@ -653,6 +659,9 @@ Public Class ColorMixer2
 
                 Next
             End With
+
+            myPen.Dispose()
+            myGraphics.Dispose()
 
             ' The next move event continues the line from here.
             Me.oldX = e.X
@@ -1294,10 +1303,11 @@ Public Class ColorMixer2
         ' Release holder brush and delete fill brush 
         DeleteObject(mhdc_fillbrush)
 
-        ' Release all DCs and bitmaps 
-        DeleteObject(SelectObject(mhdc_buffer, mhdc_fillbrush))
-        DeleteObject(SelectObject(mhdc_buffer, mhdc_bmp))
-        DeleteObject(SelectObject(mhdc_target, mhdc_target_bmp))
+        ' Select the held objects back, which frees the fill brush and both bitmaps for deleting, 
+        ' then release all DCs and bitmaps 
+        DeleteObject(SelectObject(mhdc_buffer, mhdc_holbr))
+        DeleteObject(SelectObject(mhdc_buffer, mhdc_holbmp2))
+        DeleteObject(SelectObject(mhdc_target, mhdc_holbmp))
         DeleteObject(mhdc_holbr)
         DeleteObject(pbits)
         DeleteObject(mhdc_holbmp2)
@@ -1366,7 +1376,7 @@ Public Class ColorMixer2
 
         sgr.Dispose()
         dgr.Dispose()
-        dgr.Dispose()
+        mbmp.Dispose()
 
         Return ret
 
@@ -1819,7 +1829,8 @@ Public Class ColorMixer2
                 If FlagSaveOk And (myReply = DialogResult.Yes Or myReply = DialogResult.No) Then
                     Dim myOFS As FileStream = myOpenFileDialog.OpenFile()
 
-                    Canvas.Image = Bitmap.FromStream(myOFS)
+                    ' A copy, so the picture no longer needs the stream that is closed below.
+                    Canvas.Image = New Bitmap(Bitmap.FromStream(myOFS))
 
                     ' Undo and redo both point to the newly opened image.
                     UndoPaint = CType(Canvas.Image, Bitmap)
@@ -1833,7 +1844,7 @@ Public Class ColorMixer2
             ElseIf Not NeedSave Then
 
                 Dim myOFS As FileStream = myOpenFileDialog.OpenFile()
-                Canvas.Image = Bitmap.FromStream(myOFS)
+                Canvas.Image = New Bitmap(Bitmap.FromStream(myOFS))
                 UndoPaint = CType(Canvas.Image, Bitmap)
                 RedoPaint = CType(Canvas.Image, Bitmap)
 
@@ -1983,7 +1994,7 @@ Public Class ColorMixer2
     Private Sub Help_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Help.MouseDown
 
         ' Set background for the help screen file
-        HelpScreen.BackgroundImage = Me.copyRect(Me, New RectangleF(Panel1.Location.X - 10, Panel1.Location.Y - 12, 1018, 732)).Clone
+        HelpScreen.BackgroundImage = Me.copyRect(Me, New RectangleF(Panel1.Location.X - 10, Panel1.Location.Y - 12, 1018, 732))
         HelpScreen.HelpText.Image = My.Resources.HelpScreen
 
         ' Launch Help 
@@ -2074,7 +2085,7 @@ Public Class ColorMixer2
     Private Sub Printer_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Printer.MouseDown
 
         ' Copy the area behind the graph
-        Picture = Me.copyRect(Me.Frame, New RectangleF(0, 0, Me.Frame.Width, Me.Frame.Height)).Clone
+        Picture = Me.copyRect(Me.Frame, New RectangleF(0, 0, Me.Frame.Width, Me.Frame.Height))
         MyPrintDlg.AllowSomePages = False
         MyPrintDlg.ShowHelp = True
         MyPrintDlg.Document = DocToPrint

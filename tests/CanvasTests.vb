@@ -42,6 +42,39 @@ Public Class CanvasTests
         End Using
     End Sub
 
+    ''' <summary>glibc's count of the bytes that malloc has handed out (all arenas).</summary>
+    Private Structure MallocInfo
+        Public Arena, OrdinaryBlocks, SmallBlocks, MappedBlocks, MappedBytes, Unused, FreeSmallBytes, InUseBytes, FreeBytes, KeepCost As Long
+    End Structure
+
+    <Runtime.InteropServices.DllImport("libc")>
+    Private Shared Function mallinfo2() As MallocInfo
+    End Function
+
+    ''' <summary>Native bytes in use once the bitmaps that nothing holds have been finalized.</summary>
+    Private Shared Function NativeBytesInUse() As Long
+        For i = 1 To 3
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        Next
+        Dim info = mallinfo2()
+        Return info.InUseBytes + info.MappedBytes
+    End Function
+
+    <Fact>
+    Public Sub AFillGivesBackTheBitmapsItMade()
+        Using program As New Running()
+            ShowHouse(program)
+            FillBlue(program, 250, 450)
+            Dim before = NativeBytesInUse()
+            For i = 1 To 5
+                program.Handle("Canvas_MouseDown", Running.Mouse(MouseButtons.Left, 250, 450))
+            Next
+            ' Each 800 x 600 fill makes a copy of the picture and a DIB section of 1.9 MB each.
+            Assert.InRange(NativeBytesInUse() - before, Long.MinValue, 4000000L)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub WithAnEmptyCupOrOnAnOutlineTheBrushFillsNothing()
         Using program As New Running()

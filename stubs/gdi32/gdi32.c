@@ -33,6 +33,7 @@ int GdipBitmapUnlockBits(GpBitmap *bitmap, BitmapData *data);
 /* A brush is its colour in the handle: odd, so never the address of a GpBitmap or a DC. */
 #define BRUSH_TAG 0x3
 #define IS_BRUSH(h) (((uintptr_t)(h) & 0xF) == BRUSH_TAG)
+#define WHITE_BRUSH ((void *)((uintptr_t)0xFFFFFF << 4 | BRUSH_TAG))
 
 /* Memory DCs, and the bitmaps that were made here or selected into a DC here. */
 typedef struct object { int dc; void *handle, *bitmap, *brush, *bits; struct object *next; } object;
@@ -58,9 +59,15 @@ static void drop(object *gone)
 {
     for (object **o = &objects; *o; o = &(*o)->next)
         if (*o == gone) { *o = gone->next; break; }
-    for (object *o = objects; o; o = o->next)
-        if (o->dc && o->bitmap == gone->handle) o->bitmap = NULL;
     free(gone);
+}
+
+/* The 1 x 1 bitmap that a new memory DC holds, as Windows' stock bitmap: never deleted. */
+static GpBitmap *stock_bitmap(void)
+{
+    static GpBitmap *stock;
+    if (!stock) GdipCreateBitmapFromScan0(1, 1, 0, PIXEL_FORMAT_32BPP_ARGB, NULL, &stock);
+    return stock;
 }
 
 static int size_of(GpBitmap *bitmap, GpRect *rect)
@@ -79,9 +86,14 @@ static GpBitmap *bitmap_of(void *hdc)
     return dc ? dc->bitmap : NULL;
 }
 
+/* A new memory DC holds the stock bitmap and the white stock brush, which SelectObject hands
+ * back when the DC's own objects go in. */
 void *CreateCompatibleDC(void *hdc)
 {
-    return add(1, NULL)->handle;
+    object *dc = add(1, NULL);
+    dc->bitmap = stock_bitmap();
+    dc->brush = WHITE_BRUSH;
+    return dc->handle;
 }
 
 int DeleteDC(void *hdc)
@@ -106,7 +118,7 @@ void *SelectObject(void *hdc, void *handle)
         old = dc->brush;
         dc->brush = handle;
     } else {
-        if (!find(handle, 0)) add(0, handle);
+        if (handle != stock_bitmap() && !find(handle, 0)) add(0, handle);
         old = dc->bitmap;
         dc->bitmap = handle;
     }
@@ -116,8 +128,11 @@ void *SelectObject(void *hdc, void *handle)
 int DeleteObject(void *handle)
 {
     object *bitmap = find(handle, 0);
-    if (IS_BRUSH(handle)) return 1;
+    if (IS_BRUSH(handle) || handle == stock_bitmap()) return 1;
     if (!bitmap) return 0;
+    /* As in Windows, a bitmap that is still selected into a DC is not deleted. */
+    for (object *o = objects; o; o = o->next)
+        if (o->dc && o->bitmap == handle) return 0;
     GdipDisposeImage(bitmap->handle);
     free(bitmap->bits);
     drop(bitmap);
