@@ -35,6 +35,9 @@ Friend NotInheritable Class Running
         Dim manager = resources.GetField("resourceMan", BindingFlags.NonPublic Or BindingFlags.Static)
         If Not TypeOf manager.GetValue(Nothing) Is TaggingResources Then manager.SetValue(Nothing, New TaggingResources())
 
+        ' The test thread touches no Windows Forms type until this thread has made its first control:
+        ' Mono's Windows Forms set up on two threads at once can leave the program's thread stuck.
+        Dim ready As New ManualResetEvent(False)
         Ui = New Thread(Sub()
                             ' Each start runs on a thread of its own, as in a process of its own. Mono's
                             ' Windows Forms posts background work (the canvas's picture loading) to a
@@ -43,11 +46,13 @@ Friend NotInheritable Class Running
                             Dim control As New Control()
                             control.CreateControl()
                             invoker.SetValue(Nothing, control)
+                            ready.Set()
                             GetType(ColorMixer2.ColorMixer2).Assembly.EntryPoint.Invoke(Nothing, New Object() {New String() {}})
                         End Sub)
         Ui.IsBackground = True
         Ui.SetApartmentState(ApartmentState.STA)
         Ui.Start()
+        ready.WaitOne(20000)
         If waitForWindow Then
             Form = WaitFor(Function() OpenForms().OfType(Of ColorMixer2.ColorMixer2).FirstOrDefault(Function(f) f.Visible))
             WaitForPicture()
