@@ -631,12 +631,12 @@ Public Class ColorMixer2
             ' solid line. For example, 10 px at width 4 gives p = 10 / 2 + 1 = 6. p1 and p2 are
             ' then about 1.67 px of x and y per step, pointing back toward the old point.
             Dim p As Single = myDist / (Me.myPenWidth / 2) + 1
-            Dim p1 As Single = ((CType(oldX, Single) - CType(e.X, Single)) / p)
-            Dim p2 As Single = ((CType(oldY, Single) - CType(e.Y, Single)) / p)
+            Dim p1 As Single = (oldX - e.X) / p
+            Dim p2 As Single = (oldY - e.Y) / p
 
             myGraphics = Canvas.CreateGraphics()
 
-            myPen = New Pen(Color.FromArgb(Me.myAlpha, Me.myUserColor), CType(Me.myPenWidth, Single))
+            myPen = New Pen(Color.FromArgb(Me.myAlpha, Me.myUserColor), Me.myPenWidth)
 
             With myGraphics
                 .PixelOffsetMode = PixelOffsetMode.HighQuality
