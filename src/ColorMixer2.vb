@@ -1337,13 +1337,11 @@ Public Class ColorMixer2
     ''' </summary>
     Private Function copyRect(ByVal src As Object, ByVal rect As RectangleF) As Bitmap
 
-        ' Temp store source DC and bitmap 
+        ' Temp store source DC 
         Dim shdc As System.IntPtr
-        Dim sbmp As System.IntPtr
 
-        ' Temp store destination DC and bitmap 
+        ' Temp store destination DC 
         Dim dhdc As System.IntPtr
-        Dim dbmp As System.IntPtr
 
         ' Gdi graphics of source and destination images 
         Dim sgr As System.Drawing.Graphics
@@ -1361,18 +1359,18 @@ Public Class ColorMixer2
         dgr = System.Drawing.Graphics.FromImage(mbmp)
 
         ' Get DC of both graphics object 
-        sbmp = sgr.GetHdc()
-        dbmp = dgr.GetHdc()
+        shdc = sgr.GetHdc()
+        dhdc = dgr.GetHdc()
 
         ' Copy what is on screen to the DC of destination image 
-        BitBlt(dbmp, 0, 0, CInt(rect.Width), CInt(rect.Height), sbmp, CInt(rect.X), CInt(rect.Y), SRCCOPY)
+        BitBlt(dhdc, 0, 0, CInt(rect.Width), CInt(rect.Height), shdc, CInt(rect.X), CInt(rect.Y), SRCCOPY)
 
         ' Create the result image 
         ret = CType(mbmp.Clone(), System.Drawing.Bitmap)
 
         ' delete local objects 
-        sgr.ReleaseHdc(sbmp)
-        dgr.ReleaseHdc(dbmp)
+        sgr.ReleaseHdc(shdc)
+        dgr.ReleaseHdc(dhdc)
 
         sgr.Dispose()
         dgr.Dispose()
